@@ -14,8 +14,8 @@ Public Class Form1
         End If
 
         VlhSocket5 = VLhProxy.CreatePorxy( _
-                                  "192.168.1.116", _
-                                  8080, "", "", True, 100, "", 0, 0)
+                                  My.Settings.IP, _
+                                  My.Settings.Port, "", "", True, 100, "", 0, 0)
         ' This failure goes only to the console.
         If IsNothing(VlhSocket5) Then
             Console.WriteLine("代理建立失败:请查看错误日志")
