@@ -21,7 +21,7 @@ Public Class LhProxy
     Public ReadOnly Property MaxSpeedDown As Integer
 
     Private ReadOnly listener As TcpListener
-    Private ReadOnly meter As Timer
+    Private ReadOnly meter As Timer ' held so the once-a-second measure is not collected
     Private open As Integer
     Private upBytes, downBytes As Long
     Private lastSpeed As ProxySpeed
