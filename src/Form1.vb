@@ -16,9 +16,8 @@ Public Class Form1
         VlhSocket5 = VLhProxy.CreatePorxy( _
                                   My.Settings.IP, _
                                   My.Settings.Port, "", "", True, 100, "", 0, 0)
-        ' This failure goes only to the console.
         If IsNothing(VlhSocket5) Then
-            Console.WriteLine("代理建立失败:请查看错误日志")
+            MsgBox("代理建立失败:请查看错误日志")
             Return
         End If
         Label2.Text = String.Format("本地代理IP:{0}  本地端口:{1}", VlhSocket5.VIp, VlhSocket5.VPort.ToString)
